@@ -1,0 +1,130 @@
+Imports X10
+Imports X10Interfaces
+Imports X10Fernbedienung.modPublic
+
+Public Class frmGetNumber
+    Implements IAlternativeFBModeController
+
+    ''' <summary>
+    ''' Maps remote command codes to the digit each one types. It is filled by AddBuchstabenIndexe.
+    ''' </summary>
+    Private BuchstabenIndexFinder As New Dictionary(Of EX10Command, Integer)(10)
+    Private delResult As delIntegerResult
+
+    Private Sub OK_Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        ' IsNumeric runs first, so the comparison with 0 is never tried on non-numeric text.
+        ' Negative numbers are rejected and the field is cleared.
+        If (Not IsNumeric(txtNumber.Text)) OrElse txtNumber.Text < 0 Then
+            modInfo.Info.Show(EnumInfowichtigkeit.Info, "Bitte eine Zahl eingeben oder Delete drücken")
+            txtNumber.Text = ""
+            Return
+        End If
+
+        FBMode = modPublic.EnumFBMode.Normal
+        AlternativeFBModeController = Nothing
+
+        Dim Result As Integer
+        ' Values outside the Integer range, such as "3000000000", throw here and the dialog stays
+        ' open.
+        Try
+            Result = txtNumber.Text
+        Catch
+            MessageBox.Show("Zu lange Zahl!")
+            Return
+        End Try
+
+        delResult.Invoke(Result)
+
+
+        DialogResult = DialogResult.OK
+        Close()
+    End Sub
+
+    Private Sub Cancel_Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
+        FBMode = modPublic.EnumFBMode.Normal
+        AlternativeFBModeController = Nothing
+
+        DialogResult = DialogResult.Cancel
+        Close()
+    End Sub
+
+    Sub TasteGedrückt(ByVal bszCommand As String, ByVal eCommand As Integer, ByVal lAddress As Integer, ByVal EKeyState As Integer) Implements modPublic.IAlternativeFBModeController.TasteGedrückt
+        Const All_Off As Integer = 15           'OK
+        Const All_on As Integer = 98            'Delete
+        Const FX10Command_OFF As Integer = 13
+        Const FX10Command_ON As Integer = 11
+        Const FX10Command_DIM As Integer = 19
+        Const FX10Command_BRIGHT As Integer = 12
+
+        ' Only key state 1 is acted on. All other states are ignored.
+        If EKeyState <> 1 Then Return
+        Select Case eCommand
+            Case All_Off
+                OK_Button.PerformClick()
+            Case All_on
+                ' Delete on an empty field cancels the dialog. Otherwise it removes the last
+                ' character.
+                If txtNumber.TextLength = 0 Then
+                    Cancel_Button.PerformClick()
+                Else
+                    txtNumber.Text = txtNumber.Text.Substring(0, txtNumber.TextLength - 1)
+                End If
+            Case FX10Command_ON, FX10Command_BRIGHT
+                ' An empty field counts as 1, so a first step up gives 2.
+                If txtNumber.Text = "" Then txtNumber.Text = CStr(1)
+                ' Numeric + on the text adds, e.g. "5" + 1 gives "6".
+                If IsNumeric(txtNumber.Text) Then txtNumber.Text += 1
+            Case FX10Command_OFF, FX10Command_DIM
+                If txtNumber.Text = "" Then txtNumber.Text = CStr(1)
+                If (IsNumeric(txtNumber.Text)) Then
+                    ' Stepping down stops at 1, e.g. "2" becomes "1" but "1" stays.
+                    If txtNumber.Text > 1 Then
+                        txtNumber.Text -= 1
+                    End If
+                End If
+            Case Else
+
+                If BuchstabenIndexFinder.ContainsKey(eCommand) Then
+                    txtNumber.Text &= BuchstabenIndexFinder(eCommand)
+                End If
+
+        End Select
+    End Sub
+
+    Private Sub AddBuchstabenIndexe()
+        BuchstabenIndexFinder.Add(CType(20, EX10Command), 0)
+        BuchstabenIndexFinder.Add(CType(44, EX10Command), 1)
+        BuchstabenIndexFinder.Add(CType(47, EX10Command), 2)
+        BuchstabenIndexFinder.Add(CType(42, EX10Command), 3)
+        BuchstabenIndexFinder.Add(CType(22, EX10Command), 4)
+        BuchstabenIndexFinder.Add(CType(27, EX10Command), 5)
+        BuchstabenIndexFinder.Add(CType(25, EX10Command), 6)
+        BuchstabenIndexFinder.Add(CType(23, EX10Command), 7)
+        BuchstabenIndexFinder.Add(CType(26, EX10Command), 8)
+        BuchstabenIndexFinder.Add(CType(21, EX10Command), 9)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the dialog without blocking and routes remote keys here. The number reaches
+    ''' ResultDelegate only when OK succeeds.
+    ''' </summary>
+    Sub GetNumber(ByVal Title As String, ByVal Given As String, ByRef ResultDelegate As delIntegerResult)
+
+        ' Filling only once keeps Add from throwing on duplicate keys when the same form is
+        ' reused.
+        If BuchstabenIndexFinder.Count = 0 Then
+            AddBuchstabenIndexe()
+        End If
+
+        FBMode = modPublic.EnumFBMode.GetNumber
+        AlternativeFBModeController = Me
+
+        Me.Text = Title
+        txtNumber.Text = Given
+
+        delResult = ResultDelegate
+        Me.Show()
+        Me.Activate()
+        Me.BringToFront()
+    End Sub
+End Class
