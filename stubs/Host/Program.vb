@@ -1,0 +1,11 @@
+' Stand-in for the home-automation host program: the start of everything. It loads the three
+' plug-ins of X10Fernbedienung.dll, shows the host window and unloads them when it closes.
+Module Program
+    <STAThread()> _
+    Sub Main()
+        Dim Host As New frmHost
+        Host.PluginsLaden()
+        Application.Run(Host)
+        Host.PluginsEntladen()
+    End Sub
+End Module
