@@ -82,7 +82,7 @@ Public Module modPublic
                     If EventIsNeeded(i + 5) Then MyHost.EventRaised(New X10Interfaces.StrucEvent(2, i + 5, Format(CInt(eCommand), "000") & lAddress))
                     If EventIsNeeded(8) AndAlso Not i = 2 Then MyHost.EventRaised(New X10Interfaces.StrucEvent(2, 8, Format(CInt(eCommand), "000") & lAddress))
                     If EventIsNeeded(9) Then
-                        If Not i = 1 Then MyHost.EventRaised(New X10Interfaces.StrucEvent(2, 9, eCommand))
+                        If Not i = 1 Then MyHost.EventRaised(New X10Interfaces.StrucEvent(2, 9, Format(CInt(eCommand), "000") & lAddress))
                         Exit Sub
                     End If
 
@@ -101,8 +101,8 @@ Public Module modPublic
     Public Sub UnloadFrmVirtualRemote()
         If Not MyFrmVirtualRemoteThread Is Nothing Then
             Try
-                ' Only a thread in the Running state is aborted.
-                If MyFrmVirtualRemoteThread.ThreadState = System.Threading.ThreadState.Running Then
+                ' Only a live thread is aborted; its message loop may be waiting (WaitSleepJoin).
+                If MyFrmVirtualRemoteThread.IsAlive Then
                     MyFrmVirtualRemoteThread.Abort()
                 End If
             Catch ex As Threading.ThreadAbortException

@@ -190,11 +190,11 @@ Public Class X10Fernbedienung
                 Dim TempF As New frmFastConfig
                 AlternativeFBModeController = TempF
                 TempF.Show()
-            Case Global.X10Fernbedienung.ActionID.SMSTastaturAktivieren
+            Case Global.X10Fernbedienung.ActionID.SMSTastaturAktivieren, Global.X10Fernbedienung.ActionID.SMSTastaturMitAutoDeaktivieren
                 FBMode = EnumFBMode.ToSMSTastatur
                 ' "1" means the SMS keyboard switches itself off on Enter/OK, as chosen in
-                ' CatchAddinfo.
-                Dim TempC As New clsSMSTastatur(CBool(IIf(AdditionalInformation = "1", True, False)))
+                ' CatchAddinfo; action 9 always does.
+                Dim TempC As New clsSMSTastatur(CBool(IIf(AdditionalInformation = "1" Or ActionID = Global.X10Fernbedienung.ActionID.SMSTastaturMitAutoDeaktivieren, True, False)))
                 AlternativeFBModeController = TempC
                 TempC.Start()
                 Info.Show(EnumInfowichtigkeit.SemiImportant, "SMSTastatur aktiviert")

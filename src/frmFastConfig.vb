@@ -176,7 +176,7 @@ Partial Public Class frmFastConfig
                     .Description = "Fernbedienung drücken + halten: """ & bszCommand & """"
                 End If
 
-            Case optDrückenLoslassen.CheckAlign
+            Case optDrückenLoslassen.Checked
                 If chkKanalspezifisch.Checked Then
                     .EventID = 9
                     .Description = "Fernbedienung drücken + loslassen Kanal " & lAddress & ": """ & bszCommand & """"

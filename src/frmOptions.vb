@@ -67,8 +67,9 @@ Public Class frmOptions
             ' On failure the "aus" button is checked again, which runs its handler.
             If myReturnStruc.Successfully = False Then
                 optKanalfixierungAus.Checked = True
+            Else
+                FixedToChannel = myReturnStruc.Channel
             End If
-            FixedToChannel = myReturnStruc.Channel
         End If
 
     End Sub

@@ -48,6 +48,7 @@ Public Class frmHost
         cboEreignis.SelectedIndex = 0
         cboAktion.SelectedIndex = 0
         cboHandler.SelectedIndex = 0
+        Aktualisieren()
     End Sub
 
     Public Sub PluginsEntladen()
