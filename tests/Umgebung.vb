@@ -10,12 +10,22 @@ Public MustInherit Class Umgebung
     Protected Host As frmHost
     Protected Ausgabe As New IO.StringWriter
     Private AlteAusgabe As IO.TextWriter = Console.Out
+    Private AlteFehler As IO.TextWriter = Console.Error
+    Private Uhren As New List(Of Timer)
+
+    ''' <summary>
+    ''' Without a handler, Mono ends every message loop after an error in a window's event.
+    ''' </summary>
+    Shared Sub New()
+        AddHandler Application.ThreadException, Sub(s, e) Console.WriteLine(e.Exception)
+    End Sub
 
     Public Sub New()
         IO.File.Delete(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Settings.txt"))
         FBMode = EnumFBMode.Normal
         AlternativeFBModeController = Nothing
         Console.SetOut(Ausgabe)
+        Console.SetError(Ausgabe)
     End Sub
 
     ''' <summary>
@@ -28,11 +38,13 @@ Public MustInherit Class Umgebung
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Uhren.ForEach(Sub(u) u.Dispose())
         If Host IsNot Nothing Then Host.PluginsEntladen()
         For Each Offen As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If Not Offen.InvokeRequired Then Offen.Close()
         Next
         Console.SetOut(AlteAusgabe)
+        Console.SetError(AlteFehler)
         Console.Write(Ausgabe.ToString())
     End Sub
 
@@ -68,8 +80,9 @@ Public MustInherit Class Umgebung
     ''' Runs Schritt once a window of the type is open, from a timer of the test's thread, so it
     ''' also runs while a modal window blocks the test.
     ''' </summary>
-    Protected Shared Sub BeiFenster(ByVal Typ As String, ByVal Schritt As Action(Of Form))
+    Protected Sub BeiFenster(ByVal Typ As String, ByVal Schritt As Action(Of Form))
         Dim Uhr As New Timer With {.Interval = 100}
+        Uhren.Add(Uhr)
         AddHandler Uhr.Tick, Sub()
                                  Dim Offen As Form = Fenster(Typ)
                                  If Offen Is Nothing Then Exit Sub

@@ -5,6 +5,7 @@ Module Program
     Sub Main()
         Dim Host As New frmHost
         Host.PluginsLaden()
+        AddHandler Application.ThreadException, Sub(s, e) Host.RaiseError(e.Exception, "Fensterthread")
         Application.Run(Host)
         Host.PluginsEntladen()
     End Sub
