@@ -124,13 +124,13 @@ Public Module modPublic
         MyFrmVirtualRemoteThread.Start()
     End Sub
     ''' <summary>
-    ''' Shows the form modally on its own thread. An abort from UnloadFrmVirtualRemote ends up here
-    ''' and is swallowed.
+    ''' Runs the form's message loop on its own thread; a modal loop would disable every other
+    ''' window under Mono. An abort from UnloadFrmVirtualRemote ends up here and is swallowed.
     ''' </summary>
     Private Sub ExShowFrmVirtualRemote()
         Try
             Dim frm As New frmVirtualRemote
-            frm.ShowDialog()
+            Application.Run(frm)
         Catch ex As Threading.ThreadAbortException
 
         Catch ex As Exception

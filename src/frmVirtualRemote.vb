@@ -17,9 +17,14 @@ Public Class frmVirtualRemote
         Next
     End Sub
 
+    ''' <summary>
+    ''' The key is handled on the host's window thread, so the windows that it opens or closes
+    ''' belong to that thread; Mono's windows are not safe across threads.
+    ''' </summary>
     Private Sub Senden(ByVal Taste As Button, ByVal Zustand As X10.EX10Key)
         Sequenz += 1
-        SimulateKey(Taste.Text, Taste.Tag, nudKanal.Value, Zustand, Sequenz, X10.EX10Comm.Remote, Now)
+        Dim Kanal As Integer = nudKanal.Value, Nummer As Integer = Sequenz
+        CType(MyHost.GetAdvancedController, X10Interfaces.IProgramControlling).Invoke(New SimpleDelegate(Sub() SimulateKey(Taste.Text, Taste.Tag, Kanal, Zustand, Nummer, X10.EX10Comm.Remote, Now)))
     End Sub
 
     ''' <summary>

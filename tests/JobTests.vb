@@ -81,6 +81,7 @@ Public Class JobTests
         Starten()
         Host.ExecuteSingleAction(Aktion(0))
         Taste(44, 1, X10.EX10Key.KEY_DOWN)
+        Assert.Null(Fenster("frmRecord"))
         Host.ExecuteSingleAction(Aktion(1))
         Taste(47, 1, X10.EX10Key.KEY_DOWN)
         Dim Liste = Host.GetDefinitionList()
