@@ -32,6 +32,7 @@ Public Module modPublic
     Public Delegate Sub PressAKey(ByVal bszCommand As String, ByVal eCommand As X10.EX10Command, ByVal lAddress As Integer, ByVal EKeyState As X10.EX10Key, ByVal lSequence As Integer, ByVal eCommandType As X10.EX10Comm, ByVal varTimestamp As Object)
     Public SimulateKey As PressAKey
     Public MyFrmVirtualRemoteThread As Thread
+    Private MyFrmVirtualRemote As frmVirtualRemote
     Public LastPressedKey As X10.EX10Command
     Public FixedToChannel As Integer
     Public Delegate Sub SimpleDelegate()
@@ -101,9 +102,12 @@ Public Module modPublic
     Public Sub UnloadFrmVirtualRemote()
         If Not MyFrmVirtualRemoteThread Is Nothing Then
             Try
-                ' Only a live thread is aborted; its message loop may be waiting (WaitSleepJoin).
+                ' Only a live thread is ended; its message loop may be waiting (WaitSleepJoin). The
+                ' form is closed on its own thread first, since Mono fails later when a window
+                ' thread is aborted while it paints; a thread still alive after a second is aborted.
                 If MyFrmVirtualRemoteThread.IsAlive Then
-                    MyFrmVirtualRemoteThread.Abort()
+                    If MyFrmVirtualRemote IsNot Nothing AndAlso MyFrmVirtualRemote.IsHandleCreated Then MyFrmVirtualRemote.BeginInvoke(New SimpleDelegate(AddressOf MyFrmVirtualRemote.Close))
+                    If Not MyFrmVirtualRemoteThread.Join(1000) Then MyFrmVirtualRemoteThread.Abort()
                 End If
             Catch ex As Threading.ThreadAbortException
 
@@ -130,6 +134,7 @@ Public Module modPublic
     Private Sub ExShowFrmVirtualRemote()
         Try
             Dim frm As New frmVirtualRemote
+            MyFrmVirtualRemote = frm
             Application.Run(frm)
         Catch ex As Threading.ThreadAbortException
 

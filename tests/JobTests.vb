@@ -302,4 +302,42 @@ Public Class JobTests
         Assert.Equal(3, FixedToChannel)
         Assert.Equal(EnumFBMode.Normal, FBMode)
     End Sub
+
+    <Fact()> _
+    Public Sub Job12_KanalAbfragen()
+        Starten()
+        Dim Ausgabe As IOutput = Host.Plugins(0)
+        Dim Fixieren As StrucAction = Aktion(10)
+        Bestätigen("Form", "17")
+        Assert.False(Ausgabe.CatchAddinfo(Fixieren, False))
+        Bestätigen("Form", "4")
+        Assert.True(Ausgabe.CatchAddinfo(Fixieren, False))
+        Assert.Equal("4", Fixieren.AdditionalInformation)
+    End Sub
+
+    <Fact()> _
+    Public Sub Job15_FarbenAbfragen()
+        Starten()
+        Dim Menü As IOutputHandling = Host.Plugins(1)
+        Dim Handler As New StrucOutputHandler With {.PluginID = 221}
+        BeiFenster("MessageBoxForm", Sub(f) f.Close())
+        BeiFenster("DialogForm", Sub(f)
+                                     Bestätigen("DialogForm")
+                                     f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                 End Sub)
+        Assert.True(Menü.CatchAddinfo(Handler, False))
+        Assert.Equal(Color.Black.ToArgb() & "&" & Color.Black.ToArgb(), Handler.AdditionalInformation)
+    End Sub
+
+    <Fact()> _
+    Public Sub Job16_FrageAbfragen()
+        Starten()
+        Dim Abfrage As IOutputHandling = Host.Plugins(2)
+        Dim Handler As New StrucOutputHandler With {.PluginID = 208}
+        Bestätigen("Form", "")
+        Assert.False(Abfrage.CatchAddinfo(Handler, False))
+        Bestätigen("Form", "Wirklich?")
+        Assert.True(Abfrage.CatchAddinfo(Handler, False))
+        Assert.Equal("Wirklich?", Handler.AdditionalInformation)
+    End Sub
 End Class

@@ -93,6 +93,16 @@ Public MustInherit Class Umgebung
     End Sub
 
     ''' <summary>
+    ''' Fills the window's text box, when Text is given, and clicks its OK button.
+    ''' </summary>
+    Protected Sub Bestätigen(ByVal Typ As String, Optional ByVal Text As String = Nothing)
+        BeiFenster(Typ, Sub(f)
+                            If Text IsNot Nothing Then f.Controls.OfType(Of TextBox).First().Text = Text
+                            f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                        End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Pumps the test thread's messages until Bedingung holds; False after ten seconds.
     ''' </summary>
     Protected Shared Function Warten(ByVal Bedingung As Func(Of Boolean)) As Boolean
