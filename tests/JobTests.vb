@@ -65,9 +65,9 @@ Public Class JobTests
                                                  Element(Of NumericUpDown)(Fernbedienung, "nudKanal").Value = 2
                                                  Dim OK As Button = Fernbedienung.Controls.Find("pnlTasten", True)(0).Controls.Cast(Of Button).First(Function(b) b.Text = "OK")
                                                  Dim Maus As New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)
-                                                 Dim Methode = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                                                 Methode.Invoke(OK, {Maus})
-                                                 GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(OK, {Maus})
+                                                 For Each Ereignis As String In {"OnMouseDown", "OnMouseUp"}
+                                                     GetType(Control).GetMethod(Ereignis, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(OK, {Maus})
+                                                 Next
                                              End Sub))
         Assert.True(Warten(Function() Ausgabe.ToString().Contains("Event 2, ""15""")))
         Assert.Contains("Event 0, ""15""", Ausgabe.ToString())
