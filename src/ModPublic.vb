@@ -1,4 +1,3 @@
-Imports System.Threading
 Public Module modPublic
     Public Enum EnumFBMode
         Normal
@@ -31,7 +30,6 @@ Public Module modPublic
     Public EventIsNeeded(9) As Boolean
     Public Delegate Sub PressAKey(ByVal bszCommand As String, ByVal eCommand As X10.EX10Command, ByVal lAddress As Integer, ByVal EKeyState As X10.EX10Key, ByVal lSequence As Integer, ByVal eCommandType As X10.EX10Comm, ByVal varTimestamp As Object)
     Public SimulateKey As PressAKey
-    Public MyFrmVirtualRemoteThread As Thread
     Private MyFrmVirtualRemote As frmVirtualRemote
     Public LastPressedKey As X10.EX10Command
     Public FixedToChannel As Integer
@@ -100,44 +98,32 @@ Public Module modPublic
     End Sub
 
     Public Sub UnloadFrmVirtualRemote()
-        If Not MyFrmVirtualRemoteThread Is Nothing Then
+        If Not MyFrmVirtualRemote Is Nothing Then
             Try
-                ' Only a live thread is ended; its message loop may be waiting (WaitSleepJoin). The
-                ' form is closed on its own thread first, since Mono fails later when a window
-                ' thread is aborted while it paints; a thread still alive after a second is aborted.
-                If MyFrmVirtualRemoteThread.IsAlive Then
-                    If MyFrmVirtualRemote IsNot Nothing AndAlso MyFrmVirtualRemote.IsHandleCreated Then MyFrmVirtualRemote.BeginInvoke(New SimpleDelegate(AddressOf MyFrmVirtualRemote.Close))
-                    If Not MyFrmVirtualRemoteThread.Join(1000) Then MyFrmVirtualRemoteThread.Abort()
-                End If
-            Catch ex As Threading.ThreadAbortException
-
+                MyFrmVirtualRemote.Close()
             Catch ex As Exception
                 CType(MyHost.GetAdvancedController, X10Interfaces.IProgramControlling).RaiseError(ex, "Abgefangen als die virtuelle Fernbedienung geschlossen werden sollte.")
             End Try
         End If
     End Sub
     ''' <summary>
-    ''' The previous virtual remote is unloaded first, so only one remote thread exists. Simulated
-    ''' keys use the same handler, so they pass the same channel filter and mode dispatch as real
-    ''' keys.
+    ''' The previous virtual remote is unloaded first, so only one remote exists. Simulated keys
+    ''' use the same handler, so they pass the same channel filter and mode dispatch as real keys.
     ''' </summary>
     Public Sub LoadFrmVirtualRemote()
         UnloadFrmVirtualRemote()
-        MyFrmVirtualRemoteThread = New Thread(AddressOf ExShowFrmVirtualRemote)
         SimulateKey = AddressOf X10Controller_X10Command
-        MyFrmVirtualRemoteThread.Start()
+        ExShowFrmVirtualRemote()
     End Sub
     ''' <summary>
-    ''' Runs the form's message loop on its own thread; a modal loop would disable every other
-    ''' window under Mono. An abort from UnloadFrmVirtualRemote ends up here and is swallowed.
+    ''' Shows the form non-modally on the calling thread; a modal loop would disable every other
+    ''' window under Mono.
     ''' </summary>
     Private Sub ExShowFrmVirtualRemote()
         Try
             Dim frm As New frmVirtualRemote
             MyFrmVirtualRemote = frm
-            Application.Run(frm)
-        Catch ex As Threading.ThreadAbortException
-
+            frm.Show()
         Catch ex As Exception
             CType(MyHost.GetAdvancedController, X10Interfaces.IProgramControlling).RaiseError(ex, "Aus dem Thread der virtuellen Fernbedienung.")
         End Try

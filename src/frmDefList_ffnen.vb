@@ -67,14 +67,14 @@ Public Class frmDefListÖffnen
 
         If Not PfadvorhandeneDefinitionsListen.Exists Then
             Info.Show(EnumInfowichtigkeit.Aktion, "Konnte vorhandene DefListen nicht einlesen")
-            Me.Close()
+            Cancel_Button_Click(Me, EventArgs.Empty)
             Exit Sub
         End If
         Me.Dateien = PfadvorhandeneDefinitionsListen.GetFiles("*.x10Rec")
-        ' With no folder or no matching files the dialog closes without being shown.
+        ' With no folder or no matching files the mode ends as on Abbrechen; nothing is shown.
         If Me.Dateien.Length = 0 Then
             Info.Show(EnumInfowichtigkeit.Aktion, "Konnte vorhandene DefListen nicht einlesen")
-            Me.Close()
+            Cancel_Button_Click(Me, EventArgs.Empty)
             Exit Sub
         End If
         For Each datei As IO.FileInfo In Me.Dateien

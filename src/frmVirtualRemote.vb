@@ -17,23 +17,19 @@ Public Class frmVirtualRemote
         Next
     End Sub
 
-    ''' <summary>
-    ''' The key is handled on the host's window thread, so the windows that it opens or closes
-    ''' belong to that thread; Mono's windows are not safe across threads.
-    ''' </summary>
     Private Sub Senden(ByVal Taste As Button, ByVal Zustand As X10.EX10Key)
         Sequenz += 1
-        Dim Kanal As Integer = nudKanal.Value, Nummer As Integer = Sequenz
-        CType(MyHost.GetAdvancedController, X10Interfaces.IProgramControlling).Invoke(New SimpleDelegate(Sub() SimulateKey(Taste.Text, Taste.Tag, Kanal, Zustand, Nummer, X10.EX10Comm.Remote, Now)))
+        SimulateKey(Taste.Text, Taste.Tag, nudKanal.Value, Zustand, Sequenz, X10.EX10Comm.Remote, Now)
     End Sub
 
     ''' <summary>
-    ''' A held button repeats KEY_PRESS_HOLD at the timer's pace until it is released.
+    ''' A held button repeats KEY_PRESS_HOLD at the timer's pace until it is released. The timer
+    ''' starts first, so a key that closes this remote (action 3) also stops it.
     ''' </summary>
     Private Sub Taste_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
         GehalteneTaste = sender
-        Senden(GehalteneTaste, X10.EX10Key.KEY_DOWN)
         tmrHalten.Start()
+        Senden(GehalteneTaste, X10.EX10Key.KEY_DOWN)
     End Sub
 
     Private Sub tmrHalten_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrHalten.Tick

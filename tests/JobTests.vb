@@ -56,24 +56,23 @@ Public Class JobTests
     <Fact()> _
     Public Sub Job06_VirtuelleFernbedienung()
         Starten()
-        Definieren(0, "15", Nothing, Aktion(11))
+        Definieren(5, "0152", Nothing, Aktion(3))
         Definieren(2, "15", Nothing, Aktion(11))
         Host.ExecuteSingleAction(Aktion(3))
-        Assert.True(Warten(Function() Fenster("frmVirtualRemote") IsNot Nothing))
         Dim Fernbedienung As Form = Fenster("frmVirtualRemote")
-        Fernbedienung.BeginInvoke(New Action(Sub()
-                                                 Element(Of NumericUpDown)(Fernbedienung, "nudKanal").Value = 2
-                                                 Dim OK As Button = Fernbedienung.Controls.Find("pnlTasten", True)(0).Controls.Cast(Of Button).First(Function(b) b.Text = "OK")
-                                                 Dim Maus As New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)
-                                                 For Each Ereignis As String In {"OnMouseDown", "OnMouseUp"}
-                                                     GetType(Control).GetMethod(Ereignis, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(OK, {Maus})
-                                                 Next
-                                             End Sub))
-        Assert.True(Warten(Function() Ausgabe.ToString().Contains("Event 2, ""15""")))
-        Assert.Contains("Event 0, ""15""", Ausgabe.ToString())
+        Element(Of NumericUpDown)(Fernbedienung, "nudKanal").Value = 2
+        Dim OK As Button = Fernbedienung.Controls.Find("pnlTasten", True)(0).Controls.Cast(Of Button).First(Function(b) b.Text = "OK")
+        Dim Maus As New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)
+        For Each Ereignis As String In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(Ereignis, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(OK, {Maus})
+        Next
+        Assert.Contains("Event 2, ""15""", Ausgabe.ToString())
+        Assert.True(Fernbedienung.IsDisposed)
+        Dim Neue As Form = Fenster("frmVirtualRemote")
+        Assert.NotNull(Neue)
         Host.PluginsEntladen()
         Host = Nothing
-        Assert.True(MyFrmVirtualRemoteThread.Join(5000))
+        Assert.True(Neue.IsDisposed)
     End Sub
 
     <Fact()> _
@@ -195,10 +194,22 @@ Public Class JobTests
             IO.File.WriteAllText(IO.Path.Combine(Ordner, Name), "")
         Next
         Host.ExecuteSingleAction(Aktion(6))
-        Taste(19, 1, X10.EX10Key.KEY_DOWN)
+        Taste(12, 1, X10.EX10Key.KEY_DOWN)
         Taste(15, 1, X10.EX10Key.KEY_DOWN)
         Assert.Contains("Definitionsliste öffnen: " & IO.Path.Combine(Ordner, "b.x10Rec"), Ausgabe.ToString())
         Assert.Equal(EnumFBMode.Normal, FBMode)
+    End Sub
+
+    <Fact()> _
+    Public Sub Job09_OhneDefinitionslisten()
+        Starten()
+        For Each Datei As String In IO.Directory.GetFiles(Host.GetSettingsFolder(), "*.x10Rec")
+            IO.File.Delete(Datei)
+        Next
+        Definieren(0, "44", Nothing, Aktion(10, "3"))
+        Host.ExecuteSingleAction(Aktion(6))
+        Taste(44, 3, X10.EX10Key.KEY_DOWN)
+        Assert.Equal(3, FixedToChannel)
     End Sub
 
     <Fact()> _

@@ -27,9 +27,9 @@ Public Enum EnumX10Commands
 End Enum
 
 Public Enum EnumCommand
-    Down = 12
+    Up = 12
     beendenAbbrechen = 15
-    Up = 19
+    Down = 19
     Abbrechen = 98
 End Enum
 
