@@ -41,7 +41,7 @@ Public MustInherit Class Umgebung
         Uhren.ForEach(Sub(u) u.Dispose())
         If Host IsNot Nothing Then Host.PluginsEntladen()
         For Each Offen As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If Not Offen.InvokeRequired Then Offen.Close()
+            Offen.Close()
         Next
         Console.SetOut(AlteAusgabe)
         Console.SetError(AlteFehler)

@@ -58,13 +58,6 @@ Public Class frmHost
     End Sub
 
     ''' <summary>
-    ''' Runs Aufgabe on the window's thread and waits for it; keys arrive on other threads.
-    ''' </summary>
-    Private Sub ImFenster(ByVal Aufgabe As Action)
-        If InvokeRequired Then MyBase.Invoke(Aufgabe) Else Aufgabe()
-    End Sub
-
-    ''' <summary>
     ''' The action chosen in the window after its plug-in's CatchAddinfo; Nothing when it refuses.
     ''' </summary>
     Private Function GewählteAktion() As StrucAction
@@ -94,14 +87,12 @@ Public Class frmHost
     ''' Shows the list and tells the input plug-in which of its events the list needs.
     ''' </summary>
     Private Sub Aktualisieren()
-        ImFenster(Sub()
-                      lstDefinitionen.Items.Clear()
-                      Eingabe.DefinitionListCleared()
-                      For Each Definition As StrucDefinition In Definitionen
-                          lstDefinitionen.Items.Add(Definition.Input.Description & " => " & String.Join(", ", Definition.Output.Select(Function(a) a.Description)) & If(Definition.OutputHandler Is Nothing, "", " (Handler " & Definition.OutputHandler.PluginID & ")"))
-                          If Definition.Input.PluginID = Eingabe.PluginID Then Eingabe.EventLoadedToDefinitionList(Definition.Input)
-                      Next
-                  End Sub)
+        lstDefinitionen.Items.Clear()
+        Eingabe.DefinitionListCleared()
+        For Each Definition As StrucDefinition In Definitionen
+            lstDefinitionen.Items.Add(Definition.Input.Description & " => " & String.Join(", ", Definition.Output.Select(Function(a) a.Description)) & If(Definition.OutputHandler Is Nothing, "", " (Handler " & Definition.OutputHandler.PluginID & ")"))
+            If Definition.Input.PluginID = Eingabe.PluginID Then Eingabe.EventLoadedToDefinitionList(Definition.Input)
+        Next
     End Sub
 
 #Region "IHost"
@@ -110,18 +101,16 @@ Public Class frmHost
     ''' </summary>
     Public Sub EventRaised(ByVal TheEvent As StrucEvent) Implements IHost.EventRaised
         Console.WriteLine("EventRaised: Plugin " & TheEvent.PluginID & ", Event " & TheEvent.EventID & ", """ & TheEvent.AdditionalInformation & """")
-        ImFenster(Sub()
-                      For Each Definition As StrucDefinition In Definitionen.ToArray()
-                          Dim Input As StrucEvent = Definition.Input
-                          If Input.PluginID <> TheEvent.PluginID OrElse Input.EventID <> TheEvent.EventID Then Continue For
-                          If Not Input.DontCompareAddInfo AndAlso Input.AdditionalInformation <> TheEvent.AdditionalInformation Then Continue For
-                          If Definition.OutputHandler Is Nothing Then
-                              RaiseActionCollection(Definition.Output)
-                          Else
-                              Handlers.First(Function(h) h.PluginID = Definition.OutputHandler.PluginID).DoHandlingForActions(Definition.Output, Definition.OutputHandler.AdditionalInformation)
-                          End If
-                      Next
-                  End Sub)
+        For Each Definition As StrucDefinition In Definitionen.ToArray()
+            Dim Input As StrucEvent = Definition.Input
+            If Input.PluginID <> TheEvent.PluginID OrElse Input.EventID <> TheEvent.EventID Then Continue For
+            If Not Input.DontCompareAddInfo AndAlso Input.AdditionalInformation <> TheEvent.AdditionalInformation Then Continue For
+            If Definition.OutputHandler Is Nothing Then
+                RaiseActionCollection(Definition.Output)
+            Else
+                Handlers.First(Function(h) h.PluginID = Definition.OutputHandler.PluginID).DoHandlingForActions(Definition.Output, Definition.OutputHandler.AdditionalInformation)
+            End If
+        Next
     End Sub
 
     Public Function GetAdvancedController() As IAdvancedControlling Implements IHost.GetAdvancedController
@@ -130,7 +119,7 @@ Public Class frmHost
 
     Public Sub ExecuteSingleAction(ByVal TheAction As StrucAction) Implements IHost.ExecuteSingleAction
         Console.WriteLine("Aktion: Plugin " & TheAction.PluginID & ", Action " & TheAction.ActionID & ", """ & TheAction.AdditionalInformation & """")
-        ImFenster(Sub() OutputPlugins(TheAction.PluginID).ExecuteAction(TheAction.ActionID, TheAction.AdditionalInformation))
+        OutputPlugins(TheAction.PluginID).ExecuteAction(TheAction.ActionID, TheAction.AdditionalInformation)
     End Sub
 
     Public Sub RaiseActionCollection(ByVal Actions As clsActionCollection) Implements IHost.RaiseActionCollection
@@ -186,7 +175,7 @@ Public Class frmHost
 
     Public Sub OpenDefinitionList(ByVal Path As String) Implements IDefinitionListControlling.OpenDefinitionList
         Console.WriteLine("Definitionsliste öffnen: " & Path)
-        ImFenster(Sub() Text = "X10 Host - " & Path)
+        Text = "X10 Host - " & Path
     End Sub
 
     Public Sub ActionAusführungAbbrechen() Implements IDefinitionListControlling.ActionAusführungAbbrechen
