@@ -570,7 +570,7 @@ Public Module modPublic
         Private CurrentText As String
         Private mTitle As String
         Private _IsVisible As Boolean
-        Private WithEvents tmrBlinker As New Timers.Timer(300)
+        Private WithEvents tmrBlinker As Timers.Timer
 
         Public Sub TasteGedrückt(ByVal bszCommand As String, ByVal eCommand As Integer, ByVal lAddress As Integer, ByVal EKeyState As Integer) Implements IAlternativeFBModeController.TasteGedrückt
             If EKeyState <> X10.EX10Key.KEY_DOWN Then Exit Sub
@@ -586,6 +586,8 @@ Public Module modPublic
                         ' already reset, so the input ends without calling delResult.
                         Tasten = CurrentText
                     Catch ex As Exception
+                        tmrBlinker.Stop()
+                        tmrBlinker.Dispose()
                         X10Interfaces.modInfo.Info.Show(X10Interfaces.EnumInfowichtigkeit.Fehler, "Zu lange Zahl!")
                         Exit Sub
                     End Try
@@ -673,6 +675,7 @@ Public Module modPublic
             mTitle = Title
             CurrentText = Given
             delResult = ResultDelegate
+            tmrBlinker = New Timers.Timer(300)
             tmrBlinker.AutoReset = True
             tmrBlinker.Start()
             ShowInfo()

@@ -150,6 +150,8 @@ Public Class frmOSMenu
     End Sub
 
     Private Sub frmOSMenu_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        ' Once fading out, the menu is closed: its keys would reach a cleared or a newer menu.
+        If Not FadeModeIn Then Exit Sub
         Select Case e.KeyCode
             Case Keys.Right, Keys.Down
                 Me.SelNext()
@@ -268,7 +270,7 @@ Public Class clsOSMenu
     End Sub
 
     Public Sub UnloadPlugin() Implements IPlugin.UnloadPlugin
-        If Frm IsNot Nothing Then Frm.FadeOut()
+        If Frm IsNot Nothing Then Deact()
         MyHost = Nothing
     End Sub
 #End Region
@@ -299,8 +301,10 @@ Public Class clsOSMenu
                 Frm.SetSelInd(9)
                 OKButtonPressed()
             Case Else
-                If BuchstabenIndexFinder.ContainsKey(eCommand) Then Frm.SetSelInd(BuchstabenIndexFinder(eCommand) - 1)
-                OKButtonPressed()
+                If BuchstabenIndexFinder.ContainsKey(eCommand) Then
+                    Frm.SetSelInd(BuchstabenIndexFinder(eCommand) - 1)
+                    OKButtonPressed()
+                End If
         End Select
     End Sub
 

@@ -33,6 +33,14 @@ Public Class frmDefListÖffnen
         Me.Close()
     End Sub
 
+    Private Sub frmDefListÖffnen_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' Closing by the title bar also hands the remote back, unless a newer window holds it.
+        If AlternativeFBModeController Is Me Then
+            FBMode = EnumFBMode.Normal
+            AlternativeFBModeController = Nothing
+        End If
+    End Sub
+
     Public Sub TasteGedrückt(ByVal bszCommand As String, ByVal eCommand As Integer, ByVal lAddress As Integer, ByVal EKeyState As Integer) Implements IAlternativeFBModeController.TasteGedrückt
         If EKeyState <> 1 Then Return
         Select Case eCommand
@@ -43,13 +51,13 @@ Public Class frmDefListÖffnen
                 DefCtrl.ActionAusführungAbbrechen()
             Case EnumCommand.Abbrechen
                 Me.Cancel_Button.PerformClick()
-            Case EnumCommand.Up
+            Case EnumCommand.Down
                 ' The bounds checks keep the index between 0 and Count - 1, so keys at either end
                 ' of the list do nothing.
                 If Me.lstDefinitionLists.SelectedIndex < Me.lstDefinitionLists.Items.Count - 1 Then
                     Me.lstDefinitionLists.SelectedIndex += 1
                 End If
-            Case EnumCommand.Down
+            Case EnumCommand.Up
                 If Me.lstDefinitionLists.SelectedIndex > 0 Then
                     Me.lstDefinitionLists.SelectedIndex -= 1
                 End If

@@ -20,18 +20,18 @@ Public Class frmGetNumber
             Return
         End If
 
-        FBMode = modPublic.EnumFBMode.Normal
-        AlternativeFBModeController = Nothing
-
         Dim Result As Integer
         ' Values outside the Integer range, such as "3000000000", throw here and the dialog stays
-        ' open.
+        ' open, still in the remote's number mode.
         Try
             Result = txtNumber.Text
         Catch
             MessageBox.Show("Zu lange Zahl!")
             Return
         End Try
+
+        FBMode = modPublic.EnumFBMode.Normal
+        AlternativeFBModeController = Nothing
 
         delResult.Invoke(Result)
 
@@ -46,6 +46,14 @@ Public Class frmGetNumber
 
         DialogResult = DialogResult.Cancel
         Close()
+    End Sub
+
+    Private Sub frmGetNumber_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' Closing by the title bar also hands the remote back, unless a newer window holds it.
+        If AlternativeFBModeController Is Me Then
+            FBMode = modPublic.EnumFBMode.Normal
+            AlternativeFBModeController = Nothing
+        End If
     End Sub
 
     Sub TasteGedrückt(ByVal bszCommand As String, ByVal eCommand As Integer, ByVal lAddress As Integer, ByVal EKeyState As Integer) Implements modPublic.IAlternativeFBModeController.TasteGedrückt

@@ -194,6 +194,9 @@ Public Class JobTests
             IO.File.WriteAllText(IO.Path.Combine(Ordner, Name), "")
         Next
         Host.ExecuteSingleAction(Aktion(6))
+        Fenster("frmDefListÖffnen").Close()
+        Assert.Equal(EnumFBMode.Normal, FBMode)
+        Host.ExecuteSingleAction(Aktion(6))
         Taste(12, 1, X10.EX10Key.KEY_DOWN)
         Taste(15, 1, X10.EX10Key.KEY_DOWN)
         Assert.Contains("Definitionsliste öffnen: " & IO.Path.Combine(Ordner, "b.x10Rec"), Ausgabe.ToString())
@@ -258,6 +261,9 @@ Public Class JobTests
             Taste(Code, 1, X10.EX10Key.KEY_DOWN)
         Next
         Assert.Equal(11, Zahl)
+        GetNumber("Zahl", "", New delIntegerResult(Sub(z) Zahl = z))
+        Fenster("frmGetNumber").Close()
+        Assert.Equal(EnumFBMode.Normal, FBMode)
     End Sub
 
     <Fact()> _
@@ -270,6 +276,16 @@ Public Class JobTests
             Taste(Code, 1, X10.EX10Key.KEY_DOWN)
         Next
         Assert.Equal(30, Zahl)
+        Dim Eingabe As New clsGetNumber
+        For Each Gegeben As String In {"7", ""}
+            Eingabe.GetNumber("Zahl", Gegeben, New delIntegerResult(Sub(z) Zahl = z))
+            Taste(15, 1, X10.EX10Key.KEY_DOWN)
+        Next
+        Assert.Equal(7, Zahl)
+        Threading.Thread.Sleep(100)
+        Dim Bisher As String = Ausgabe.ToString()
+        Threading.Thread.Sleep(700)
+        Assert.Equal(Bisher, Ausgabe.ToString())
     End Sub
 
     <Fact()> _
@@ -292,11 +308,14 @@ Public Class JobTests
         Dim Handler As New StrucOutputHandler With {.PluginID = 221, .AdditionalInformation = Color.Black.ToArgb() & "&" & Color.Red.ToArgb()}
         Definieren(0, "6", Handler, Aktion(10, "5"), Aktion(10, "7"))
         Taste(6, 1, X10.EX10Key.KEY_DOWN)
+        Dim Menü As Form = Fenster("frmOSMenu")
+        Taste(35, 1, X10.EX10Key.KEY_DOWN)
         Assert.Equal(EnumFBMode.OSMenu, FBMode)
         Taste(12, 1, X10.EX10Key.KEY_DOWN)
         Taste(15, 1, X10.EX10Key.KEY_DOWN)
         Assert.Equal(7, FixedToChannel)
         Assert.Equal(EnumFBMode.Normal, FBMode)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Menü, {New KeyEventArgs(Keys.Enter)})
     End Sub
 
     <Fact()> _

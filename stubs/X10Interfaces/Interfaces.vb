@@ -27,9 +27,9 @@ Public Enum EnumX10Commands
 End Enum
 
 Public Enum EnumCommand
-    Up = 12
+    Down = 12
     beendenAbbrechen = 15
-    Down = 19
+    Up = 19
     Abbrechen = 98
 End Enum
 
