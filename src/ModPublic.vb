@@ -386,10 +386,10 @@ Public Module modPublic
                     FBMode = EnumFBMode.Normal
                     AlternativeFBModeController = Nothing
                     Exit Sub
-                Case 98, 161
+                Case X10.EX10Command.xcExit, 161
                     Call keybd_event(8, 0, 0, 0)
                     keybd_event(8, 0, KEYEVENTF_KEYUP, 0)
-                Case 15, 151
+                Case X10.EX10Command.xcOk, 151
                     Call keybd_event(13, 0, 0, 0)
                     keybd_event(13, 0, KEYEVENTF_KEYUP, 0)
                     If CloseAtEnter Then
@@ -428,16 +428,16 @@ Public Module modPublic
                     tmrTimeOut.Stop()
                     tmrTimeOut.Start()
                     Exit Sub
-                Case 11
+                Case X10.EX10Command.xcRight
                     Call keybd_event(39, 0, 0, 0)
                     keybd_event(39, 0, KEYEVENTF_KEYUP, 0)
-                Case 13
+                Case X10.EX10Command.xcLeft
                     Call keybd_event(37, 0, 0, 0)
                     keybd_event(37, 0, KEYEVENTF_KEYUP, 0)
-                Case 19
+                Case X10.EX10Command.xcUp
                     Call keybd_event(38, 0, 0, 0)
                     keybd_event(38, 0, KEYEVENTF_KEYUP, 0)
-                Case 12
+                Case X10.EX10Command.xcDown
                     Call keybd_event(40, 0, 0, 0)
                     keybd_event(40, 0, KEYEVENTF_KEYUP, 0)
                 Case Else
@@ -520,16 +520,16 @@ Public Module modPublic
         End Sub
 
         Private Sub AddBuchstabenIndexe()
-            BuchstabenIndexFinder.Add(20, 0)
-            BuchstabenIndexFinder.Add(44, 1)
-            BuchstabenIndexFinder.Add(47, 2)
-            BuchstabenIndexFinder.Add(42, 3)
-            BuchstabenIndexFinder.Add(22, 4)
-            BuchstabenIndexFinder.Add(27, 5)
-            BuchstabenIndexFinder.Add(25, 6)
-            BuchstabenIndexFinder.Add(23, 7)
-            BuchstabenIndexFinder.Add(26, 8)
-            BuchstabenIndexFinder.Add(21, 9)
+            BuchstabenIndexFinder.Add(X10.EX10Command.x0, 0)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcA, 1)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcB, 2)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcC, 3)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcD, 4)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcE, 5)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcF, 6)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcG, 7)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcH, 8)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcI, 9)
         End Sub
     End Class
 
@@ -577,7 +577,7 @@ Public Module modPublic
             Dim Tasten As Integer
 
             Select Case eCommand
-                Case 15
+                Case X10.EX10Command.xcOk
                     'ok
                     FBMode = EnumFBMode.Normal
                     AlternativeFBModeController = Nothing
@@ -599,7 +599,7 @@ Public Module modPublic
                     ShowInfo()
                     'Warten auf neue verwendung - um Glitches zu vermeiden:
                     X10Interfaces.modInfo.Info.InfoAusblenden()
-                Case 98
+                Case X10.EX10Command.xcExit
                     'loeschen
                     If CurrentText.Length = 0 Then
                         FBMode = EnumFBMode.Normal
@@ -619,7 +619,7 @@ Public Module modPublic
                     End If
                     Exit Sub
 
-                Case 11, 12
+                Case X10.EX10Command.xcRight, X10.EX10Command.xcDown
                     'Number Steigen
                     If CurrentText = "" Then
                         ' Empty text starts at 0, so the first step up gives 1.
@@ -627,7 +627,7 @@ Public Module modPublic
                     End If
                     If IsNumeric(CurrentText) Then CurrentText = CurrentText + 1
                     ShowInfo()
-                Case 13, 19
+                Case X10.EX10Command.xcLeft, X10.EX10Command.xcUp
                     'Number fallen
                     If CurrentText = "" Then
                         ' Empty text starts at 2, so the first step down gives 1. The value never
@@ -652,16 +652,16 @@ Public Module modPublic
         End Sub
 
         Private Sub AddBuchstabenIndexe()
-            BuchstabenIndexFinder.Add(20, 0)
-            BuchstabenIndexFinder.Add(44, 1)
-            BuchstabenIndexFinder.Add(47, 2)
-            BuchstabenIndexFinder.Add(42, 3)
-            BuchstabenIndexFinder.Add(22, 4)
-            BuchstabenIndexFinder.Add(27, 5)
-            BuchstabenIndexFinder.Add(25, 6)
-            BuchstabenIndexFinder.Add(23, 7)
-            BuchstabenIndexFinder.Add(26, 8)
-            BuchstabenIndexFinder.Add(21, 9)
+            BuchstabenIndexFinder.Add(X10.EX10Command.x0, 0)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcA, 1)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcB, 2)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcC, 3)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcD, 4)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcE, 5)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcF, 6)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcG, 7)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcH, 8)
+            BuchstabenIndexFinder.Add(X10.EX10Command.xcI, 9)
         End Sub
 
         Public Sub GetNumber(ByVal Title As String, ByVal Given As String, ByRef ResultDelegate As X10Interfaces.delIntegerResult)

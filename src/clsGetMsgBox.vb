@@ -25,18 +25,13 @@ Public Class clsGetMsgBox
     End Sub
 
     Public Sub TasteGedrückt(ByVal bszCommand As String, ByVal eCommand As Integer, ByVal lAddress As Integer, ByVal EKeyState As Integer) Implements modPublic.IAlternativeFBModeController.TasteGedrückt
-        Const All_Off As Integer = 15           'OK
-        Const All_on As Integer = 98            'Delete
-        ' This is the same code that types 8 in the number dialog, which matches the hints below.
-        Const off As Integer = 26               'c8
-
-        If EKeyState <> 1 Then Return
+        If EKeyState <> EX10Key.KEY_DOWN Then Return
 
         Dim Res As MsgBoxResult
         Dim TasteGültig As Boolean = True
 
         Select Case eCommand
-            Case All_Off
+            Case EX10Command.xcOk
                 ' All six button sets are listed, so the OK key always yields a result.
                 Select Case xButtons
                     Case MessageBoxButtons.AbortRetryIgnore, MessageBoxButtons.RetryCancel
@@ -46,7 +41,7 @@ Public Class clsGetMsgBox
                     Case MessageBoxButtons.YesNoCancel, MessageBoxButtons.YesNo
                         Res = MsgBoxResult.Yes
                 End Select
-            Case All_on
+            Case EX10Command.xcExit
                 Select Case xButtons
                     Case MessageBoxButtons.OKCancel, MessageBoxButtons.AbortRetryIgnore, MessageBoxButtons.YesNoCancel, MessageBoxButtons.RetryCancel
                         Res = MsgBoxResult.Cancel
@@ -55,7 +50,8 @@ Public Class clsGetMsgBox
                     Case Else
                         TasteGültig = False
                 End Select
-            Case off
+            Case EX10Command.xcH
+                ' Key 8, as the hints below say.
                 Select Case xButtons
                     Case MessageBoxButtons.AbortRetryIgnore
                         Res = MsgBoxResult.Ignore

@@ -286,7 +286,7 @@ Public Class clsOSMenu
 
     Public Sub TasteGedrückt(ByVal bszCommand As String, ByVal eCommand As Integer, ByVal lAddress As Integer, ByVal EKeyState As Integer) Implements IAlternativeFBModeController.TasteGedrückt
         ' Only the press state counts; hold and release reports are ignored.
-        If EKeyState <> KeyState.Pressed Then Exit Sub
+        If EKeyState <> EX10Key.KEY_DOWN Then Exit Sub
 
         Select Case eCommand
             Case EX10Command.xcOk

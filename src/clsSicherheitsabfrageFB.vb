@@ -6,13 +6,13 @@ Public Class clsSicherheitsabfrageFB
     Private TheActs As X10Interfaces.clsActionCollection
     Private MyHost As X10Interfaces.IHost
     Public Sub TasteGedrückt(ByVal bszCommand As String, ByVal eCommand As Integer, ByVal lAddress As Integer, ByVal EKeyState As Integer) Implements modPublic.IAlternativeFBModeController.TasteGedrückt
-        ' Only key state 1 is handled; every other state is ignored.
-        If EKeyState <> 1 Then Exit Sub
+        ' Only key presses are handled; hold and release are ignored.
+        If EKeyState <> X10.EX10Key.KEY_DOWN Then Exit Sub
         Select Case eCommand
-            Case X10Interfaces.EnumX10Commands.PLAY_DOWN
+            Case X10.EX10Command.xcOk
                 'Yes
                 Ja()
-            ' Any key other than PLAY_DOWN answers No, so an unexpected key also closes the
+            ' Any key other than OK answers No, so an unexpected key also closes the
             ' prompt.
             Case Else
                 'No

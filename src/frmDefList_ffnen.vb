@@ -42,22 +42,22 @@ Public Class frmDefListÖffnen
     End Sub
 
     Public Sub TasteGedrückt(ByVal bszCommand As String, ByVal eCommand As Integer, ByVal lAddress As Integer, ByVal EKeyState As Integer) Implements IAlternativeFBModeController.TasteGedrückt
-        If EKeyState <> 1 Then Return
+        If EKeyState <> X10.EX10Key.KEY_DOWN Then Return
         Select Case eCommand
-            Case EnumCommand.beendenAbbrechen
+            Case X10.EX10Command.xcOk
                 ' The chosen list is opened and the dialog closed before the running action is
                 ' aborted.
                 Me.OK_Button.PerformClick()
                 DefCtrl.ActionAusführungAbbrechen()
-            Case EnumCommand.Abbrechen
+            Case X10.EX10Command.xcExit
                 Me.Cancel_Button.PerformClick()
-            Case EnumCommand.Down
+            Case X10.EX10Command.xcDown
                 ' The bounds checks keep the index between 0 and Count - 1, so keys at either end
                 ' of the list do nothing.
                 If Me.lstDefinitionLists.SelectedIndex < Me.lstDefinitionLists.Items.Count - 1 Then
                     Me.lstDefinitionLists.SelectedIndex += 1
                 End If
-            Case EnumCommand.Up
+            Case X10.EX10Command.xcUp
                 If Me.lstDefinitionLists.SelectedIndex > 0 Then
                     Me.lstDefinitionLists.SelectedIndex -= 1
                 End If

@@ -113,11 +113,10 @@ Partial Public Class frmFastConfig
     End Sub
 
     Public Sub TasteGedrückt(ByVal bszCommand As String, ByVal eCommand As Integer, ByVal lAddress As Integer, ByVal EKeyState As Integer) Implements modPublic.IAlternativeFBModeController.TasteGedrückt
-        ' Only key state 2 creates a rule; every other state is ignored.
-        If EKeyState <> 2 Then Exit Sub
-        ' The first state-2 event after the form opens is dropped and creates no rule; later ones
-        ' do.
-        If First AndAlso EKeyState = 2 Then
+        ' Only key releases create a rule; every other state is ignored.
+        If EKeyState <> X10.EX10Key.KEY_UP Then Exit Sub
+        ' The first release after the form opens is dropped and creates no rule; later ones do.
+        If First AndAlso EKeyState = X10.EX10Key.KEY_UP Then
             First = False
             Exit Sub
         End If

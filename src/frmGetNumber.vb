@@ -57,19 +57,12 @@ Public Class frmGetNumber
     End Sub
 
     Sub TasteGedrückt(ByVal bszCommand As String, ByVal eCommand As Integer, ByVal lAddress As Integer, ByVal EKeyState As Integer) Implements modPublic.IAlternativeFBModeController.TasteGedrückt
-        Const All_Off As Integer = 15           'OK
-        Const All_on As Integer = 98            'Delete
-        Const FX10Command_OFF As Integer = 13
-        Const FX10Command_ON As Integer = 11
-        Const FX10Command_DIM As Integer = 19
-        Const FX10Command_BRIGHT As Integer = 12
-
-        ' Only key state 1 is acted on. All other states are ignored.
-        If EKeyState <> 1 Then Return
+        ' Only key presses are acted on. Hold and release are ignored.
+        If EKeyState <> EX10Key.KEY_DOWN Then Return
         Select Case eCommand
-            Case All_Off
+            Case EX10Command.xcOk
                 OK_Button.PerformClick()
-            Case All_on
+            Case EX10Command.xcExit
                 ' Delete on an empty field cancels the dialog. Otherwise it removes the last
                 ' character.
                 If txtNumber.TextLength = 0 Then
@@ -77,12 +70,12 @@ Public Class frmGetNumber
                 Else
                     txtNumber.Text = txtNumber.Text.Substring(0, txtNumber.TextLength - 1)
                 End If
-            Case FX10Command_ON, FX10Command_BRIGHT
+            Case EX10Command.xcRight, EX10Command.xcDown
                 ' An empty field counts as 1, so a first step up gives 2.
                 If txtNumber.Text = "" Then txtNumber.Text = CStr(1)
                 ' Numeric + on the text adds, e.g. "5" + 1 gives "6".
                 If IsNumeric(txtNumber.Text) Then txtNumber.Text += 1
-            Case FX10Command_OFF, FX10Command_DIM
+            Case EX10Command.xcLeft, EX10Command.xcUp
                 If txtNumber.Text = "" Then txtNumber.Text = CStr(1)
                 If (IsNumeric(txtNumber.Text)) Then
                     ' Stepping down stops at 1, e.g. "2" becomes "1" but "1" stays.
@@ -100,16 +93,16 @@ Public Class frmGetNumber
     End Sub
 
     Private Sub AddBuchstabenIndexe()
-        BuchstabenIndexFinder.Add(CType(20, EX10Command), 0)
-        BuchstabenIndexFinder.Add(CType(44, EX10Command), 1)
-        BuchstabenIndexFinder.Add(CType(47, EX10Command), 2)
-        BuchstabenIndexFinder.Add(CType(42, EX10Command), 3)
-        BuchstabenIndexFinder.Add(CType(22, EX10Command), 4)
-        BuchstabenIndexFinder.Add(CType(27, EX10Command), 5)
-        BuchstabenIndexFinder.Add(CType(25, EX10Command), 6)
-        BuchstabenIndexFinder.Add(CType(23, EX10Command), 7)
-        BuchstabenIndexFinder.Add(CType(26, EX10Command), 8)
-        BuchstabenIndexFinder.Add(CType(21, EX10Command), 9)
+        BuchstabenIndexFinder.Add(EX10Command.x0, 0)
+        BuchstabenIndexFinder.Add(EX10Command.xcA, 1)
+        BuchstabenIndexFinder.Add(EX10Command.xcB, 2)
+        BuchstabenIndexFinder.Add(EX10Command.xcC, 3)
+        BuchstabenIndexFinder.Add(EX10Command.xcD, 4)
+        BuchstabenIndexFinder.Add(EX10Command.xcE, 5)
+        BuchstabenIndexFinder.Add(EX10Command.xcF, 6)
+        BuchstabenIndexFinder.Add(EX10Command.xcG, 7)
+        BuchstabenIndexFinder.Add(EX10Command.xcH, 8)
+        BuchstabenIndexFinder.Add(EX10Command.xcI, 9)
     End Sub
 
     ''' <summary>

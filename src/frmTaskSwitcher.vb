@@ -28,17 +28,17 @@ Public Class frmTaskSwitcher
     End Sub
 
     Public Sub TasteGedrückt(ByVal bszCommand As String, ByVal eCommand As Integer, ByVal lAddress As Integer, ByVal EKeyState As Integer) Implements IAlternativeFBModeController.TasteGedrückt
-        If EKeyState <> 1 Then Exit Sub
+        If EKeyState <> X10.EX10Key.KEY_DOWN Then Exit Sub
         Select Case eCommand
-            Case X10Interfaces.EnumX10Commands.SHIFT_RIGHT
+            Case X10.EX10Command.xcRight
                 'F-
                 If lstWindows.SelectedIndex < lstWindows.Items.Count - 1 Then lstWindows.SelectedIndex += 1
                 Exit Sub
-            Case X10Interfaces.EnumX10Commands.SHIFT_LEFT
+            Case X10.EX10Command.xcLeft
                 'F+
                 If lstWindows.SelectedIndex <> 0 Then lstWindows.SelectedIndex -= 1
                 Exit Sub
-            Case X10Interfaces.EnumX10Commands.PLAY_DOWN
+            Case X10.EX10Command.xcOk
                 'OK
                 tmrVerz.Enabled = False
                 Try

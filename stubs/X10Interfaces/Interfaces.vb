@@ -20,23 +20,6 @@ Public Enum EnumInfowichtigkeit
     [Error]
 End Enum
 
-Public Enum EnumX10Commands
-    SHIFT_RIGHT = 11
-    SHIFT_LEFT = 13
-    PLAY_DOWN = 15
-End Enum
-
-Public Enum EnumCommand
-    Down = 12
-    beendenAbbrechen = 15
-    Up = 19
-    Abbrechen = 98
-End Enum
-
-Public Enum KeyState
-    Pressed = 1
-End Enum
-
 Public Delegate Sub delIntegerResult(ByVal Result As Integer)
 Public Delegate Sub delMsgBoxResult(ByVal Result As MsgBoxResult)
 Public Delegate Sub delGetNumber(ByVal Title As String, ByVal Given As String, ByRef ResultDelegate As delIntegerResult)
