@@ -4,7 +4,7 @@
 Public Enum ActionID
     DrückenNewDefinition
     DrückenHaltenNewDefinition
-    ConfigurationToolOÖffnen
+    ConfigurationToolÖffnen
     VirtualRemoteÖffnen
     FastConfigurationToolÖffnen
     SMSTastaturAktivieren

@@ -73,15 +73,15 @@ Public Module modPublic
                     End Select
 
 
-                    If EventIsNeeded(i) Then MyHost.EventRaised(New X10Interfaces.StrucEvent(2, i, eCommand))
-                    If EventIsNeeded(3) AndAlso Not i = 2 Then MyHost.EventRaised(New X10Interfaces.StrucEvent(2, 3, eCommand))
-                    If EventIsNeeded(4) AndAlso Not i = 1 Then MyHost.EventRaised(New X10Interfaces.StrucEvent(2, 4, eCommand))
+                    If EventIsNeeded(i) Then MyHost.EventRaised(New X10Interfaces.StrucEvent(MyPluginID, i, eCommand))
+                    If EventIsNeeded(EventID.EDrücken_Halten) AndAlso Not i = 2 Then MyHost.EventRaised(New X10Interfaces.StrucEvent(MyPluginID, EventID.EDrücken_Halten, eCommand))
+                    If EventIsNeeded(EventID.EDrücken_Loslassen) AndAlso Not i = 1 Then MyHost.EventRaised(New X10Interfaces.StrucEvent(MyPluginID, EventID.EDrücken_Loslassen, eCommand))
                     ' The text is the command padded to three digits followed by the address.
                     ' Example: command 7 on address 3 gives "0073".
-                    If EventIsNeeded(i + 5) Then MyHost.EventRaised(New X10Interfaces.StrucEvent(2, i + 5, Format(CInt(eCommand), "000") & lAddress))
-                    If EventIsNeeded(8) AndAlso Not i = 2 Then MyHost.EventRaised(New X10Interfaces.StrucEvent(2, 8, Format(CInt(eCommand), "000") & lAddress))
-                    If EventIsNeeded(9) Then
-                        If Not i = 1 Then MyHost.EventRaised(New X10Interfaces.StrucEvent(2, 9, Format(CInt(eCommand), "000") & lAddress))
+                    If EventIsNeeded(i + 5) Then MyHost.EventRaised(New X10Interfaces.StrucEvent(MyPluginID, i + 5, Format(CInt(eCommand), "000") & lAddress))
+                    If EventIsNeeded(EventID.CSpezDrücken_Halten) AndAlso Not i = 2 Then MyHost.EventRaised(New X10Interfaces.StrucEvent(MyPluginID, EventID.CSpezDrücken_Halten, Format(CInt(eCommand), "000") & lAddress))
+                    If EventIsNeeded(EventID.CSpezDrücken_Loslassen) Then
+                        If Not i = 1 Then MyHost.EventRaised(New X10Interfaces.StrucEvent(MyPluginID, EventID.CSpezDrücken_Loslassen, Format(CInt(eCommand), "000") & lAddress))
                         Exit Sub
                     End If
 
@@ -304,9 +304,8 @@ Public Module modPublic
                 If tmpDef Is Nothing Then
                     Exit Sub
                 Else
-                    ' Event kind 0 is key down, the same index as in EventIsNeeded. Plugin ID 2
-                    ' matches MyPluginID.
-                    tmpDef.Input = New X10Interfaces.StrucEvent(2, 0, eCommand, "Fernbedienung drücken: """ & GetKeyName(eCommand, bszCommand) & """")
+                    ' The event kind is the same index as in EventIsNeeded.
+                    tmpDef.Input = New X10Interfaces.StrucEvent(MyPluginID, EventID.EDrücken, eCommand, "Fernbedienung drücken: """ & GetKeyName(eCommand, bszCommand) & """")
                     DefController.AddDefinition(tmpDef, True)
                 End If
             Else
@@ -320,8 +319,7 @@ Public Module modPublic
                 If tmpDef Is Nothing Then
                     Exit Sub
                 Else
-                    ' Event kind 3 fires on key down or hold.
-                    tmpDef.Input = New X10Interfaces.StrucEvent(2, 3, eCommand, "Fernbedienung drücken + halten: """ & GetKeyName(eCommand, bszCommand) & """")
+                    tmpDef.Input = New X10Interfaces.StrucEvent(MyPluginID, EventID.EDrücken_Halten, eCommand, "Fernbedienung drücken + halten: """ & GetKeyName(eCommand, bszCommand) & """")
                     DefController.AddDefinition(tmpDef, True)
                 End If
 

@@ -20,7 +20,7 @@ Public Class X10Fernbedienung
 
     Public ReadOnly Property PluginID() As Integer Implements IPlugin.PluginID
         Get
-            Return 2
+            Return MyPluginID
         End Get
     End Property
 
@@ -181,7 +181,7 @@ Public Class X10Fernbedienung
                 AlternativeFBModeController = mTemp
                 ' Both recording actions share one class; the flag is True only for press + hold.
                 mTemp.Start(ActionID = Global.X10Fernbedienung.ActionID.DrückenHaltenNewDefinition)
-            Case Global.X10Fernbedienung.ActionID.ConfigurationToolOÖffnen
+            Case Global.X10Fernbedienung.ActionID.ConfigurationToolÖffnen
                 ShowOptions()
             Case Global.X10Fernbedienung.ActionID.VirtualRemoteÖffnen
                 LoadFrmVirtualRemote()
@@ -255,21 +255,20 @@ Public Class X10Fernbedienung
 
     End Function
     Public Function GetActionList() As String() Implements IOutput.GetActionList
-        ' Entries 9–11 are set by number. Because CatchAddinfo looks descriptions up by ActionID,
-        ' these positions must match the corresponding ActionID values.
+        ' CatchAddinfo looks descriptions up by ActionID, so each entry sits at its ActionID.
         Dim strs(11) As String
         strs(ActionID.DrückenNewDefinition) = "Neue Definition hinzufügen (drücken)"
         strs(ActionID.DrückenHaltenNewDefinition) = "Neue Definition hinzufügen (dr.+halten)"
-        strs(ActionID.ConfigurationToolOÖffnen) = "Optionen öffnen"
+        strs(ActionID.ConfigurationToolÖffnen) = "Optionen öffnen"
         strs(ActionID.VirtualRemoteÖffnen) = "VirtualRemote öffnen"
         strs(ActionID.FastConfigurationToolÖffnen) = "FastconfigurationTool öffnen"
         strs(ActionID.SMSTastaturAktivieren) = "SMSTastatur aktivieren"
         strs(ActionID.DefListeÖffnen) = "DefListe zum Öffnen wählen"
         strs(ActionID.FBDeaktivieren) = "Fernbedienung deaktivieren"
         strs(ActionID.TaskSwitcherAn) = "TaskSwitcher anzeigen"
-        strs(9) = "SMSTastatur mit AutoDeaktivieren"
-        strs(10) = "Input auf Kanal fixieren"
-        strs(11) = "Kanal-Fixierung aufheben"
+        strs(ActionID.SMSTastaturMitAutoDeaktivieren) = "SMSTastatur mit AutoDeaktivieren"
+        strs(ActionID.FixInputToChannel) = "Input auf Kanal fixieren"
+        strs(ActionID.FixInputToChannelCancel) = "Kanal-Fixierung aufheben"
         Return strs
     End Function
 #End Region

@@ -129,7 +129,7 @@ Partial Public Class frmFastConfig
 
         NewDefinition.Input = New StrucEvent
         With NewDefinition.Input
-            .PluginID = 2
+            .PluginID = MyPluginID
             ' With the channel option, the command is padded to three digits and the address
             ' appended, e.g. command 7 on address 12 gives "00712"; without it, only 7 is stored.
             .AdditionalInformation = IIf(chkKanalspezifisch.Checked, _
@@ -141,46 +141,46 @@ Partial Public Class frmFastConfig
         Select Case True
             Case optDrücken.Checked
                 If chkKanalspezifisch.Checked Then
-                    .EventID = 5
+                    .EventID = EventID.CSpezDrücken
                     .Description = "Fernbedienung drücken Kanal " & lAddress & ": """ & bszCommand & """"
                 Else
-                    .EventID = 0
+                    .EventID = EventID.EDrücken
                     .Description = "Fernbedienung drücken: """ & bszCommand & """"
                 End If
 
             Case optHalten.Checked
                 If chkKanalspezifisch.Checked Then
-                    .EventID = 6
+                    .EventID = EventID.CSpezHalten
                     .Description = "Fernbedienung halten Kanal " & lAddress & ": """ & bszCommand & """"
                 Else
-                    .EventID = 1
+                    .EventID = EventID.EHalten
                     .Description = "Fernbedienung halten: """ & bszCommand & """"
                 End If
 
             Case optLoslassen.Checked
                 If chkKanalspezifisch.Checked Then
-                    .EventID = 7
+                    .EventID = EventID.CSpezLoslassen
                     .Description = "Fernbedienung loslassen Kanal " & lAddress & ": """ & bszCommand & """"
                 Else
-                    .EventID = 2
+                    .EventID = EventID.ELoslassen
                     .Description = "Fernbedienung loslassen: """ & bszCommand & """"
                 End If
 
             Case optDrückenHalten.Checked
                 If chkKanalspezifisch.Checked Then
-                    .EventID = 8
+                    .EventID = EventID.CSpezDrücken_Halten
                     .Description = "Fernbedienung drücken + halten Kanal " & lAddress & ": """ & bszCommand & """"
                 Else
-                    .EventID = 3
+                    .EventID = EventID.EDrücken_Halten
                     .Description = "Fernbedienung drücken + halten: """ & bszCommand & """"
                 End If
 
             Case optDrückenLoslassen.Checked
                 If chkKanalspezifisch.Checked Then
-                    .EventID = 9
+                    .EventID = EventID.CSpezDrücken_Loslassen
                     .Description = "Fernbedienung drücken + loslassen Kanal " & lAddress & ": """ & bszCommand & """"
                 Else
-                    .EventID = 4
+                    .EventID = EventID.EDrücken_Loslassen
                     .Description = "Fernbedienung drücken + loslassen: """ & bszCommand & """"
                 End If
 
