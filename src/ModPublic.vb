@@ -385,11 +385,11 @@ Public Module modPublic
                     AlternativeFBModeController = Nothing
                     Exit Sub
                 Case X10.EX10Command.xcExit, 161
-                    Call keybd_event(8, 0, 0, 0)
-                    keybd_event(8, 0, KEYEVENTF_KEYUP, 0)
+                    Call keybd_event(Keys.Back, 0, 0, 0)
+                    keybd_event(Keys.Back, 0, KEYEVENTF_KEYUP, 0)
                 Case X10.EX10Command.xcOk, 151
-                    Call keybd_event(13, 0, 0, 0)
-                    keybd_event(13, 0, KEYEVENTF_KEYUP, 0)
+                    Call keybd_event(Keys.Enter, 0, 0, 0)
+                    keybd_event(Keys.Enter, 0, KEYEVENTF_KEYUP, 0)
                     If CloseAtEnter Then
                         X10Interfaces.modInfo.Info.Show(X10Interfaces.EnumInfowichtigkeit.Debug, "SMSTastatur deaktiviert")
                         FBMode = EnumFBMode.Normal
@@ -427,17 +427,17 @@ Public Module modPublic
                     tmrTimeOut.Start()
                     Exit Sub
                 Case X10.EX10Command.xcRight
-                    Call keybd_event(39, 0, 0, 0)
-                    keybd_event(39, 0, KEYEVENTF_KEYUP, 0)
+                    Call keybd_event(Keys.Right, 0, 0, 0)
+                    keybd_event(Keys.Right, 0, KEYEVENTF_KEYUP, 0)
                 Case X10.EX10Command.xcLeft
-                    Call keybd_event(37, 0, 0, 0)
-                    keybd_event(37, 0, KEYEVENTF_KEYUP, 0)
+                    Call keybd_event(Keys.Left, 0, 0, 0)
+                    keybd_event(Keys.Left, 0, KEYEVENTF_KEYUP, 0)
                 Case X10.EX10Command.xcUp
-                    Call keybd_event(38, 0, 0, 0)
-                    keybd_event(38, 0, KEYEVENTF_KEYUP, 0)
+                    Call keybd_event(Keys.Up, 0, 0, 0)
+                    keybd_event(Keys.Up, 0, KEYEVENTF_KEYUP, 0)
                 Case X10.EX10Command.xcDown
-                    Call keybd_event(40, 0, 0, 0)
-                    keybd_event(40, 0, KEYEVENTF_KEYUP, 0)
+                    Call keybd_event(Keys.Down, 0, 0, 0)
+                    keybd_event(Keys.Down, 0, KEYEVENTF_KEYUP, 0)
                 Case Else
 
                     If Not BuchstabenIndexFinder.ContainsKey(eCommand) Then

@@ -194,7 +194,7 @@ Public Class X10Fernbedienung
                 FBMode = EnumFBMode.ToSMSTastatur
                 ' "1" means the SMS keyboard switches itself off on Enter/OK, as chosen in
                 ' CatchAddinfo; action 9 always does.
-                Dim TempC As New clsSMSTastatur(CBool(IIf(AdditionalInformation = "1" Or ActionID = Global.X10Fernbedienung.ActionID.SMSTastaturMitAutoDeaktivieren, True, False)))
+                Dim TempC As New clsSMSTastatur(AdditionalInformation = "1" Or ActionID = Global.X10Fernbedienung.ActionID.SMSTastaturMitAutoDeaktivieren)
                 AlternativeFBModeController = TempC
                 TempC.Start()
                 Info.Show(EnumInfowichtigkeit.SemiImportant, "SMSTastatur aktiviert")
@@ -249,7 +249,7 @@ Public Class X10Fernbedienung
                 Dim Temp() As String = GetActionList()
                 ' Actions without extra input use their list text as the description, indexed by
                 ' ActionID.
-                TheAction.Description = Temp(CInt(TheAction.ActionID))
+                TheAction.Description = Temp(TheAction.ActionID)
                 Return True
         End Select
 

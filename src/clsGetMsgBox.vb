@@ -98,8 +98,8 @@ Public Class clsGetMsgBox
         ' The key press and release (flag 2) only close the box. The result reported is Res, not
         ' the button the key activates.
         SetForegroundWindow(hWnd)
-        keybd_event(13, 0, 0, 0)
-        keybd_event(13, 0, 2, 0)
+        keybd_event(Keys.Enter, 0, 0, 0)
+        keybd_event(Keys.Enter, 0, 2, 0)
         ' Lets pending messages, including the keystroke, be processed before the result is
         ' reported.
         Application.DoEvents()

@@ -158,12 +158,11 @@ Public Class frmOSMenu
             Case Keys.Left, Keys.Up
                 Me.SelPrev()
             Case Keys.D1 To Keys.D9
-                ' Keys.D1 is 49 and Keys.NumPad1 is 97, so key 1 selects index 0. Key 0 selects
-                ' the tenth entry (index 9).
-                SetSelInd(e.KeyCode - 49)
+                ' Key 1 selects index 0, and key 0 the tenth entry (index 9).
+                SetSelInd(e.KeyCode - Keys.D1)
                 mCls.OKButtonPressed()
             Case Keys.NumPad1 To Keys.NumPad9
-                SetSelInd(e.KeyCode - 97)
+                SetSelInd(e.KeyCode - Keys.NumPad1)
                 mCls.OKButtonPressed()
             Case Keys.D0, Keys.NumPad0
                 SetSelInd(9)

@@ -72,11 +72,11 @@ Public Class frmGetNumber
                 End If
             Case EX10Command.xcRight, EX10Command.xcDown
                 ' An empty field counts as 1, so a first step up gives 2.
-                If txtNumber.Text = "" Then txtNumber.Text = CStr(1)
+                If txtNumber.Text = "" Then txtNumber.Text = "1"
                 ' Numeric + on the text adds, e.g. "5" + 1 gives "6".
                 If IsNumeric(txtNumber.Text) Then txtNumber.Text += 1
             Case EX10Command.xcLeft, EX10Command.xcUp
-                If txtNumber.Text = "" Then txtNumber.Text = CStr(1)
+                If txtNumber.Text = "" Then txtNumber.Text = "1"
                 If (IsNumeric(txtNumber.Text)) Then
                     ' Stepping down stops at 1, e.g. "2" becomes "1" but "1" stays.
                     If txtNumber.Text > 1 Then
