@@ -572,7 +572,7 @@ Public Module modPublic
 
         Public Sub TasteGedrückt(ByVal bszCommand As String, ByVal eCommand As Integer, ByVal lAddress As Integer, ByVal EKeyState As Integer) Implements IAlternativeFBModeController.TasteGedrückt
             If EKeyState <> X10.EX10Key.KEY_DOWN Then Exit Sub
-            Dim Tasten As Integer
+            Dim Zahl As Integer
 
             Select Case eCommand
                 Case X10.EX10Command.xcOk
@@ -582,7 +582,7 @@ Public Module modPublic
                     Try
                         ' Empty text or a value too large for Integer throws here. The mode is
                         ' already reset, so the input ends without calling delResult.
-                        Tasten = CurrentText
+                        Zahl = CurrentText
                     Catch ex As Exception
                         tmrBlinker.Stop()
                         tmrBlinker.Dispose()
@@ -590,7 +590,7 @@ Public Module modPublic
                         Exit Sub
                     End Try
                     ' The result is delivered before the blinker is stopped.
-                    delResult.Invoke(Tasten)
+                    delResult.Invoke(Zahl)
                     tmrBlinker.Stop()
                     tmrBlinker.Dispose()
                     _IsVisible = False

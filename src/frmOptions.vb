@@ -33,7 +33,7 @@ Public Class frmOptions
         cboNummernEingabe.SelectedIndex = X10Interfaces.Settings.Setting("FBNummernEingabe")
         ' Only "1" turns the box on; any other stored value leaves it off.
         chkMsgBoxErsatz.Checked = X10Interfaces.Settings.Setting("FBMsgBoxErsatz") = "1"
-        pr = True
+        Geladen = True
     End Sub
 
 
@@ -51,10 +51,10 @@ Public Class frmOptions
     ''' Stays False until Load has set the radio buttons, so those changes do not start a key
     ''' capture or reset the channel.
     ''' </summary>
-    Private pr As Boolean
+    Private Geladen As Boolean
 
     Private Sub optKanalFixierungAn_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optKanalFixierungAn.CheckedChanged
-        If pr And optKanalFixierungAn.Checked Then
+        If Geladen And optKanalFixierungAn.Checked Then
             MessageBox.Show("Bitte drücken Sie nachdem Sie auf OK geklickt haben, eine beliebige Taste auf der Fernbedienung. Ihr zugewiesene Definitionen werden nicht ausgeführt, aber dadurch wird der Kanal Ihrer Fernbedienung ermittelt.")
             FBMode = EnumFBMode.RecordToFrmRecord
             Dim MyNewClsRecordToFrmRecord As New clsRecordToFrmRecord
@@ -75,7 +75,7 @@ Public Class frmOptions
     End Sub
 
     Private Sub optKanalfixierungAus_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optKanalfixierungAus.CheckedChanged
-        If pr And optKanalfixierungAus.Checked Then
+        If Geladen And optKanalfixierungAus.Checked Then
             FixedToChannel = -1
         End If
 

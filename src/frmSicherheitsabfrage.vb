@@ -8,7 +8,7 @@ Public Class frmSicherheitsabfrage
         MyCls.Ja()
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNein.Click
+    Private Sub cmdNein_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNein.Click
         MyCls.Nein()
     End Sub
 

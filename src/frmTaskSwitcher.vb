@@ -2,9 +2,10 @@ Public Class frmTaskSwitcher
     Implements IAlternativeFBModeController
 
     ''' <summary>
-    ''' pr also stays True when no window was found, which makes the next tick close the form.
+    ''' ListenUpdate also stays True when no window was found, which makes the next tick close the
+    ''' form.
     ''' </summary>
-    Private pr As Boolean ' Am Update der Listbox beteiligt
+    Private ListenUpdate As Boolean ' Am Update der Listbox beteiligt
 
     ' Filter on windows we want to display
     Private Declare Function IsWindowVisible Lib "user32.dll" (ByVal hWnd As IntPtr) As Boolean
@@ -54,7 +55,7 @@ Public Class frmTaskSwitcher
     End Sub
 
     Private Sub lstWindows_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstWindows.SelectedIndexChanged
-        If pr Then Exit Sub
+        If ListenUpdate Then Exit Sub
         ' Turning the timer off and on restarts the countdown. A window is activated only once the
         ' selection has rested for the interval, 1500 ms by default.
         tmrVerz.Enabled = False
@@ -62,9 +63,9 @@ Public Class frmTaskSwitcher
     End Sub
 
     Private Sub tmrVerz_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrVerz.Tick
-        ' Only an empty list leaves pr True, so this tick closes the form instead of activating a
-        ' window.
-        If pr Then Me.Close() : Exit Sub
+        ' Only an empty list leaves ListenUpdate True, so this tick closes the form instead of
+        ' activating a window.
+        If ListenUpdate Then Me.Close() : Exit Sub
         Try
             AppActivate(lstWindows.Text)
         Catch
@@ -76,11 +77,11 @@ Public Class frmTaskSwitcher
         lstWindows.Items.Clear()
         EnumWindows(AddressOf EnumTitleDescription, IntPtr.Zero)
         If lstWindows.Items.Count > 0 Then
-            pr = True
+            ListenUpdate = True
             lstWindows.SelectedIndex = 0
-            pr = False
+            ListenUpdate = False
         Else
-            pr = True
+            ListenUpdate = True
             ' With nothing to show, a 10 ms tick closes the form right after loading.
             tmrVerz.Interval = 10
             tmrVerz.Enabled = True
